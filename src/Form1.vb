@@ -637,7 +637,7 @@ Public Class Form1
             Dim Ib2 = IP2.GetAddressBytes()
             Dim I1 As Long = Ib1(0) * 2 ^ 24 + Ib1(1) * 2 ^ 16 + Ib1(2) * 2 ^ 8 + Ib1(3)
             Dim I2 As Long = Ib2(0) * 2 ^ 24 + Ib2(1) * 2 ^ 16 + Ib2(2) * 2 ^ 8 + Ib2(3)
-            e.SortResult = String.Compare(I1.ToString, I2.ToString)
+            e.SortResult = I1.CompareTo(I2)
             e.Handled = True
         Else
             e.Handled = False
