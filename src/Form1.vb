@@ -192,7 +192,7 @@ Public Class Form1
             IPCollComboBox.SelectedIndex = Integer.Parse(SR.ReadLine())
             pIPCatcher.IPIndex = IPCollComboBox.SelectedIndex
             ' The two checkboxes are kept opposite. Setting Checked runs their CheckedChanged
-            ' handlers, which start or stop the listener and set the timer.
+            ' handlers, which start or stop the listener. The timer runs in either mode.
             CheckBoxBackground.Checked = Not CheckBoxRefreshTimer.Checked
             Try
                 ' Minutes to milliseconds: "15" gives 900,000 ms. Anything under 90,000 ms (1.5
@@ -206,7 +206,7 @@ Public Class Form1
             End If
 
             Try
-                TimerRefresh.Enabled = CheckBoxRefreshTimer.Checked
+                TimerRefresh.Enabled = True
                 While Not SR.EndOfStream
                     TextBox2.AppendText(SR.ReadLine + vbCrLf)
                 End While
@@ -414,13 +414,15 @@ Public Class Form1
     End Sub
     Private Sub DeleteRowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteRowToolStripMenuItem.Click
         Try
-            ' Each removal also drops the row from SelectedRows, so SelectedR - li always names
-            ' the last remaining selected row.
+            ' The selected rows are taken before the first removal: removing the current row
+            ' moves the selection to the next row under Mono.
             Dim SelectedR = DataGridView2.SelectedRows.Count - 1
+            Dim Selected(SelectedR) As DataGridViewRow
+            DataGridView2.SelectedRows.CopyTo(Selected, 0)
             Dim R As DataGridViewRow
             Dim li = 0
             For li = 0 To SelectedR
-                R = DataGridView2.SelectedRows(SelectedR - li)
+                R = Selected(SelectedR - li)
                 DataGridView2.Rows.RemoveAt(R.Index)
             Next
         Catch ex As Exception

@@ -14,6 +14,15 @@ Module Harness
         Return (Now - age).ToString("yyyy-MM-dd HH:mm:ss")
     End Function
 
+    Function MacOf(ByVal host As Integer) As String
+        Return "02:00:0A:E7:00:" & host.ToString("X2")
+    End Function
+
+    ''' <summary>Lines of macs.txt for hosts 10.231.0.N, seen age ago.</summary>
+    Function Hosts(ByVal age As TimeSpan, ByVal ParamArray numbers() As Integer) As String
+        Return String.Join(vbCrLf, numbers.Select(Function(n) "10.231.0." & n & "#" & MacOf(n) & "#host" & n & "#" & Stamp(age)))
+    End Function
+
     Function Start(Optional ByVal active As Boolean = True, Optional ByVal ranges As String = "10.231.0-1-3",
                    Optional ByVal macs As String = "", Optional ByVal groups As String = "0") As Form1
         Dim bin = Path.GetDirectoryName(GetType(Form1).Assembly.Location)
@@ -22,6 +31,11 @@ Module Harness
         File.WriteAllText("settings.txt", "15" & vbCrLf & active & vbCrLf & "0" & vbCrLf & ranges & vbCrLf)
         File.WriteAllText("macs.txt", macs)
         File.WriteAllText("groups.txt", groups & vbCrLf)
+        Return Reopen()
+    End Function
+
+    ''' <summary>Shows a new Form1 over the data files as they stand.</summary>
+    Function Reopen() As Form1
         Dim form As New Form1
         Dim shown = False
         AddHandler form.Shown, Sub() shown = True
@@ -53,7 +67,7 @@ Module Harness
     End Function
 
     Sub SelectRows(ByVal grid As DataGridView, ByVal ParamArray indexes() As Integer)
-        grid.ClearSelection()
+        grid.CurrentCell = grid.Rows(indexes.Last).Cells(0)
         For Each i In indexes
             grid.Rows(i).Selected = True
         Next
