@@ -247,9 +247,13 @@ Public Class JobTests
     <Fact>
     Sub ClosingHidesAndTheMenusEndTheProgram()
         Dim form = Start()
+        Raise(form.ButtonSave, "OnMouseEnter", EventArgs.Empty)
+        Assert.Equal(form.ButtonSave.Tag, form.ToolStripStatusLabel1.Text)
         form.Close()
         Assert.False(form.Visible)
         Assert.False(form.IsDisposed)
+        Raise(form.NotifyIcon1, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+        Assert.True(form.Visible)
         form.FileMenuClose.PerformClick()
         Assert.True(form.IsDisposed)
         form = Reopen()

@@ -3,7 +3,7 @@
 # wolarp-peer (10.231.0.2, fixed MAC). Safe to run again. Needs root.
 set -e
 ns=wolarp peer=wolarp-peer
-ip netns list | grep -qw "^$ns" && exit 0
+[ -e /run/netns/$ns ] && exit 0
 ip netns add $ns
 ip netns add $peer
 ip link add wa0 netns $ns type veth peer name wa1 netns $peer
