@@ -67,31 +67,35 @@ Public Class Form1
             ButtonArpNow.Text = "STOP"
             Dim IP As String = "0.0.0.0"
             pARPObjDo = New DoArp("0.0.0.0")
-            For CIP = 0 To TextBox2.Lines.Length - 1
-                If TextBox2.Lines(CIP).Length > 4 Then
-                    Dim IPParts() As String = TextBox2.Lines(CIP).Split("-"c)
-                    Dim IP3 As String = IPParts(0)
-                    Dim IPS As String = IPParts(1)
-                    Dim IPE As String = IPParts(2)
-                    For ld = Integer.Parse(IPS) To Integer.Parse(IPE)
-                        IP = IP3 + "." + CStr(ld)
-                        pARPObjDo.arp(IP)
-                        ' DoEvents lets the STOP click and the results marshalled by arpdohander
-                        ' run during the loop. The 50 ms pause spaces out the requests, each of
-                        ' which gets its own thread.
-                        Application.DoEvents()
-                        Sleep(50)
-                        If Arping = False Then
-                            Exit For
-                        End If
-                    Next
-                End If
-                If Arping = False Then
-                    Exit For
-                End If
-            Next
-            Arping = False
-            ButtonArpNow.Text = "ARP Now"
+            Try
+                For CIP = 0 To TextBox2.Lines.Length - 1
+                    If TextBox2.Lines(CIP).Length > 4 Then
+                        Dim IPParts() As String = TextBox2.Lines(CIP).Split("-"c)
+                        Dim IP3 As String = IPParts(0)
+                        Dim IPS As String = IPParts(1)
+                        Dim IPE As String = IPParts(2)
+                        For ld = Integer.Parse(IPS) To Integer.Parse(IPE)
+                            IP = IP3 + "." + CStr(ld)
+                            pARPObjDo.arp(IP)
+                            ' DoEvents lets the STOP click and the results marshalled by arpdohander
+                            ' run during the loop. The 50 ms pause spaces out the requests, each of
+                            ' which gets its own thread.
+                            Application.DoEvents()
+                            Sleep(50)
+                            If Arping = False Then
+                                Exit For
+                            End If
+                        Next
+                    End If
+                    If Arping = False Then
+                        Exit For
+                    End If
+                Next
+            Finally
+                ' A range line that does not parse ends the scan too, and its error goes to the caller.
+                Arping = False
+                ButtonArpNow.Text = "ARP Now"
+            End Try
             If CheckBoxRefreshTimer.Enabled Then
                 MergeAll()
             End If
@@ -137,8 +141,10 @@ Public Class Form1
         Dim IPs() As String = {"", "", ""}
         Dim IP3() As String
         Try
-            For ci = 0 To TextBox2.Lines.Length - 2
+            For ci = 0 To TextBox2.Lines.Length - 1
                 S1 = TextBox2.Lines(ci)
+                ' The empty line after a final newline, as Form1_Shown leaves it, holds no range.
+                If S1 = "" And ci = TextBox2.Lines.Length - 1 Then Exit For
                 IPs = S1.Split("-")
                 Dim IP3S = IPs(0)
                 Dim IS1 = IPs(1)
@@ -175,8 +181,8 @@ Public Class Form1
     Private Sub Form1_Shown(sender As Object, e As System.EventArgs) Handles MyBase.Shown
 
         Try
-            ' The NIC list is bound before the saved index is applied below. Setting SelectedIndex
-            ' past the end of the list throws.
+            ' The NIC list is bound before the saved index is applied below. A saved index past the
+            ' end of the list is not applied, so the first NIC stays selected.
             IPCollComboBox.DataSource = pIPCatcher.IPCollection
         Catch ex As Exception
             MsgBox("Error on Filling up ComboBox with Values, maybe the system doesnt have any NIC with valid IP")
@@ -189,7 +195,8 @@ Public Class Form1
             TextBox2.Text = ""
             TextBox1.Text = SR.ReadLine()
             CheckBoxRefreshTimer.Checked = Boolean.Parse(SR.ReadLine())
-            IPCollComboBox.SelectedIndex = Integer.Parse(SR.ReadLine())
+            Dim NIC = Integer.Parse(SR.ReadLine())
+            If NIC < IPCollComboBox.Items.Count Then IPCollComboBox.SelectedIndex = NIC
             pIPCatcher.IPIndex = IPCollComboBox.SelectedIndex
             ' The two checkboxes are kept opposite. Setting Checked runs their CheckedChanged
             ' handlers, which start or stop the listener. The timer runs in either mode.
@@ -229,7 +236,7 @@ Public Class Form1
             End Try
 
         Catch ex As Exception
-            Throw New Exception("Error parsing parameter file settings.txt")
+            MsgBox("Error parsing parameter file settings.txt")
         End Try
         Try
 
@@ -241,10 +248,10 @@ Public Class Form1
             ' Before loading, the only row is the new-row placeholder.
             DataGridView2.Rows(DataGridView2.Rows.Count - 1).DefaultCellStyle.BackColor = Color.White
             While Not SR2.EndOfStream
-                ' Each line needs four '#'-separated fields. A shorter line throws and ends this
-                ' whole block, so the coloring and license load below are skipped too.
+                ' Each line needs four '#'-separated fields. A shorter line is skipped, so the file
+                ' is still closed and the coloring and license load below still run.
                 SDP2 = SR2.ReadLine.Split("#"c)
-                DataGridView2.Rows.Add(SDP2(0), SDP2(1), SDP2(2), SDP2(3))
+                If SDP2.Length > 3 Then DataGridView2.Rows.Add(SDP2(0), SDP2(1), SDP2(2), SDP2(3))
             End While
             SR2.Close()
             FS2.Close()
@@ -506,7 +513,8 @@ Public Class Form1
         If CheckBoxBackground.Checked Then
             MergeAll()
         Else
-            ArpNow()
+            ' Through the button's handler, so that a scan error is shown as a click's is.
+            ButtonArpNow_Click(sender, e)
         End If
     End Sub
 
@@ -524,8 +532,9 @@ Public Class Form1
     End Sub
 
     Private Sub newip(ByVal IP As String) Handles pIPCatcher.NewIPDetected
-        ' Assigning a WithEvents field moves the NewMAC handler to the new DoArp instance.
-        pARPObjDo = New DoArp("0.0.0.0")
+        ' Assigning a WithEvents field moves the NewMAC handler to the new DoArp instance, and the
+        ' results still pending on the old one are lost, so an existing instance is kept.
+        If pARPObjDo Is Nothing Then pARPObjDo = New DoArp("0.0.0.0")
         pARPObjDo.arp(IP)
     End Sub
 
@@ -567,12 +576,13 @@ Public Class Form1
 
     ''' <summary>
     ''' Closing from the window only hides it to the tray. Only the two menu items set CloseFromMenu
-    ''' and let the form close, and the flag is reset for the next close.
+    ''' and let the form close, and the flag is reset for the next close. A close that does not come
+    ''' from the user, such as a Windows shutdown or logoff, goes through.
     ''' </summary>
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Me.Visible = False
 
-        If Not CloseFromMenu Then
+        If Not CloseFromMenu And e.CloseReason = CloseReason.UserClosing Then
             e.Cancel = True
         Else
             e.Cancel = False
@@ -633,8 +643,11 @@ Public Class Form1
         If e.Column.Index = 0 Then
             Dim S1 As String = e.CellValue1.ToString
             Dim S2 As String = e.CellValue2.ToString
-            Dim IP1 = IPAddress.Parse(S1)
-            Dim IP2 = IPAddress.Parse(S2)
+            ' Text that is no address, such as MergeAll's blank row, sorts as 0.0.0.0.
+            Dim IP1 As IPAddress = Nothing
+            Dim IP2 As IPAddress = Nothing
+            If Not IPAddress.TryParse(S1, IP1) Then IP1 = IPAddress.Any
+            If Not IPAddress.TryParse(S2, IP2) Then IP2 = IPAddress.Any
             Dim Ib1 = IP1.GetAddressBytes()
             Dim Ib2 = IP2.GetAddressBytes()
             Dim I1 As Long = Ib1(0) * 2 ^ 24 + Ib1(1) * 2 ^ 16 + Ib1(2) * 2 ^ 8 + Ib1(3)
@@ -829,7 +842,6 @@ Public Class Form1
 
     Public Class DoArp
         Private pArpIP As ArpIP
-        Private MAC As String
         Public Event NewMAC(ByVal MAC As String, ByVal IP As String)
         Public Sub New(ByVal ip As String)
             pArpIP = New ArpIP(ip)
@@ -839,7 +851,7 @@ Public Class Form1
         ''' runs on that worker thread, so NewMAC is raised there too.
         ''' </summary>
         Public Sub threadarp(ByVal ip As Object)
-            MAC = pArpIP.arp(ip)
+            Dim MAC As String = pArpIP.arp(ip)
             RaiseEvent NewMAC(MAC, ip)
         End Sub
         Public Sub arp(ByVal ip As String)
@@ -871,15 +883,15 @@ Public Class Form1
         Public Function arp(ByVal ppIP As String) As String
             Try
                 Dim mydebugstring As String
-                pSysIP = IPAddress.Parse(ppIP)
-                Dim BIP() As Byte = pSysIP.GetAddressBytes
+                Dim SysIP As IPAddress = IPAddress.Parse(ppIP)
+                Dim BIP() As Byte = SysIP.GetAddressBytes
                 Dim myMac(5) As Byte
 
 
                 Dim myLen As Int32 = myMac.Length
                 ' BitConverter keeps the address bytes in the order they appear in the address
                 ' when they are packed into the Int32.
-                SendARPRq(BitConverter.ToInt32(pSysIP.GetAddressBytes, 0), 0, myMac, myLen)
+                SendARPRq(BitConverter.ToInt32(SysIP.GetAddressBytes, 0), 0, myMac, myLen)
                 mydebugstring = BitConverter.ToString(myMac, 0, myMac.Length)
                 ' "00-1A-2B-3C-4D-5E" becomes "00:1A:2B:3C:4D:5E".
                 mydebugstring = mydebugstring.Replace("-", ":")

@@ -58,7 +58,10 @@ Class IPCatcher
         End Try
     End Sub
     Public Sub ClearColl()
-        IPColl.Clear()
+        ' The UI thread clears IPColl while receive callbacks check and add to it.
+        SyncLock IPColl
+            IPColl.Clear()
+        End SyncLock
     End Sub
     ''' <summary>
     ''' Only IPv4 addresses go into pIPColl, in the order DNS returns them.
@@ -131,7 +134,7 @@ Class IPCatcher
     ''' <summary>
     ''' This runs on a callback thread, so NewIPDetected handlers are not raised on the UI thread.
     ''' </summary>
-    Private Sub onrecive()
+    Private Sub onrecive(ByVal ar As IAsyncResult)
         Dim i As Integer = 12
         Dim str As String = ""
         Dim mbuffer(buffer.Length) As Byte
@@ -143,15 +146,18 @@ Class IPCatcher
         str = str.Remove(str.Length - 1, 1)
         ' When ReportOnce is set, each address is raised only once until ClearColl. When it is
         ' cleared, every packet is raised.
-        If Not ip = str And Not str = "0.0.0.0" And (Not IPColl.Contains(str) Or Not pReportOnce) Then
-            RaiseEvent NewIPDetected(str)
-            ' The address is stored as its own key, so Contains matches it.
-            If Not IPColl.Contains(str) Then IPColl.Add(str, str)
-        End If
+        SyncLock IPColl
+            If Not ip = str And Not str = "0.0.0.0" And (Not IPColl.Contains(str) Or Not pReportOnce) Then
+                RaiseEvent NewIPDetected(str)
+                ' The address is stored as its own key, so Contains matches it.
+                If Not IPColl.Contains(str) Then IPColl.Add(str, str)
+            End If
+        End SyncLock
         Array.Clear(buffer, 0, buffer.Length)
-        ' Errors are swallowed, so the receive loop ends silently once the socket is closed.
+        ' Errors are swallowed, so the receive loop ends silently once the socket is closed. The
+        ' receive ended is the callback's own, which may complete before BeginReceive has returned.
         Try
-            sock.EndReceive(asres)
+            sock.EndReceive(ar)
             asres = sock.BeginReceive(buffer, 0, buffer.Length, SocketFlags.None, AddressOf onrecive, Nothing)
         Catch ex As Exception
 

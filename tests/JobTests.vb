@@ -16,6 +16,21 @@ Public Class JobTests
         Finally
             Finish(form)
         End Try
+        File.WriteAllText("settings.txt", "15" & vbCrLf & "True" & vbCrLf & "99" & vbCrLf & "10.231.0-1-20" & vbCrLf)
+        form = Reopen()
+        Try
+            Assert.Equal("10.231.0-1-20", form.TextBox2.Lines(0))
+        Finally
+            Finish(form)
+        End Try
+        File.Delete("settings.txt")
+        Assert.NotNull(Answering(Sub() form = Reopen()))
+        Try
+            Assert.Equal({"10.231.0.5"}, Cells(form.DataGridView2, 0))
+            Assert.Equal("Lab", form.ComboBoxGroupWOL.Items(0).ToString)
+        Finally
+            Finish(form)
+        End Try
     End Sub
 
     <Fact>
@@ -28,6 +43,9 @@ Public Class JobTests
             Assert.Equal(PeerMAC, Cells(form.DataGridView2, 1)(row))
             Assert.Equal("wolpeer", Cells(form.DataGridView2, 2)(row))
             Assert.StartsWith(PeerIP & "#" & PeerMAC & "#wolpeer#", File.ReadAllText("macs.txt"))
+            form.TextBox2.Text = "10.231.0"
+            Assert.Equal("ERROR While doing ArpNOW", Answering(Sub() form.ButtonArpNow.PerformClick()))
+            Assert.Equal("ARP Now", form.ButtonArpNow.Text)
             WaitFor(Function() False, 3.5)
         Finally
             Finish(form)
@@ -199,9 +217,9 @@ Public Class JobTests
             form.TextBox2.Text = "10.231.0-1-20" & vbCrLf & "10.231.1-5-9" & vbCrLf
             form.Button1.PerformClick()
             Assert.Equal({"20", "True", "0", "10.231.0-1-20", "10.231.1-5-9"}, File.ReadAllLines("settings.txt"))
-            For Each bad In {"10.231.0-1-256", "10.231.0-9-3", "10.231-1-3"}
+            For Each bad In {"10.231.0-1-256" & vbCrLf, "10.231.0-9-3" & vbCrLf, "10.231-1-3" & vbCrLf, "10.231.0-1-20" & vbCrLf & "10.231.0-9-3"}
                 File.Delete("settings.txt")
-                form.TextBox2.Text = bad & vbCrLf
+                form.TextBox2.Text = bad
                 Assert.NotNull(Answering(Sub() form.Button1.PerformClick()))
                 Assert.False(File.Exists("settings.txt"), bad)
             Next
@@ -228,6 +246,8 @@ Public Class JobTests
             WaitFor(Function() Cells(form.DataGridView2, 0).Contains(PeerIP))
             form.TimerRefresh.Stop()
             Assert.Contains(PeerIP, Cells(form.DataGridView2, 0))
+            form.TextBox2.Text = "10.231.0"
+            Assert.Equal("ERROR While doing ArpNOW", Answering(Sub() Raise(form.TimerRefresh, "OnTick", EventArgs.Empty)))
             WaitFor(Function() False, 3.5)
         Finally
             Finish(form)
@@ -254,6 +274,9 @@ Public Class JobTests
         Assert.False(form.IsDisposed)
         Raise(form.NotifyIcon1, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
         Assert.True(form.Visible)
+        Dim shutdown As New FormClosingEventArgs(CloseReason.WindowsShutDown, False)
+        Raise(form, "OnFormClosing", shutdown)
+        Assert.False(shutdown.Cancel)
         form.FileMenuClose.PerformClick()
         Assert.True(form.IsDisposed)
         form = Reopen()

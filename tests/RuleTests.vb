@@ -39,6 +39,7 @@ Public Class RuleTests
             Assert.Equal(-1, compare(0, "5.0.0.1", "10.0.0.1"))
             Assert.Equal(1, compare(0, "10.0.0.10", "10.0.0.9"))
             Assert.Equal(0, compare(0, "10.0.0.9", "10.0.0.9"))
+            Assert.Equal(-1, compare(0, " ", "10.0.0.1"))
             Assert.Null(compare(1, "5.0.0.1", "10.0.0.1"))
         Finally
             Finish(form)
