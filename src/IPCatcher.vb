@@ -11,7 +11,6 @@ Class IPCatcher
     Private buffer(1522) As Byte
     Private sock As Socket
     Private ip As String
-    Private asres As IAsyncResult
     Private inarr() As Byte = {0, 0, 0, 0}
     Private outarr(3) As Byte
     Private pReportOnce As Boolean = True
@@ -120,7 +119,7 @@ Class IPCatcher
                 ' packet on that adapter.
                 sock.SetSocketOption(SocketOptionLevel.IP, SocketOptionName.AcceptConnection, True)
                 sock.IOControl(IOControlCode.ReceiveAll, inarr, outarr)
-                asres = sock.BeginReceive(buffer, 0, buffer.Length, SocketFlags.None, AddressOf onrecive, Nothing)
+                sock.BeginReceive(buffer, 0, buffer.Length, SocketFlags.None, AddressOf onrecive, Nothing)
             Else
                 MsgBox("Error Binding to : " + ip)
             End If
@@ -158,7 +157,7 @@ Class IPCatcher
         ' receive ended is the callback's own, which may complete before BeginReceive has returned.
         Try
             sock.EndReceive(ar)
-            asres = sock.BeginReceive(buffer, 0, buffer.Length, SocketFlags.None, AddressOf onrecive, Nothing)
+            sock.BeginReceive(buffer, 0, buffer.Length, SocketFlags.None, AddressOf onrecive, Nothing)
         Catch ex As Exception
 
         End Try
