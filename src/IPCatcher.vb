@@ -117,7 +117,7 @@ Class IPCatcher
                 sock.Bind(New IPEndPoint(tIP, 0))
                 ' The socket must be bound before ReceiveAll is set, so that it receives every IP
                 ' packet on that adapter.
-                sock.SetSocketOption(SocketOptionLevel.IP, SocketOptionName.AcceptConnection, True)
+                sock.SetSocketOption(SocketOptionLevel.IP, SocketOptionName.HeaderIncluded, True)
                 sock.IOControl(IOControlCode.ReceiveAll, inarr, outarr)
                 sock.BeginReceive(buffer, 0, buffer.Length, SocketFlags.None, AddressOf onrecive, Nothing)
             Else
