@@ -67,7 +67,6 @@ Class IPCatcher
     ''' </summary>
     Private Sub FillIPColl()
 
-        Dim tIP0 As System.Net.IPAddress
         Dim host As System.Net.IPHostEntry = Dns.GetHostEntry(Dns.GetHostName)
         Dim idx As Integer = 0
         For idx = 0 To host.AddressList.Length - 1
@@ -75,13 +74,10 @@ Class IPCatcher
             ip = host.AddressList(idx).ToString
 
 
-            If System.Net.IPAddress.TryParse(ip, tIP0) Then
-                If tIP0.AddressFamily = Net.Sockets.AddressFamily.InterNetwork Then pIPColl.Add(ip)
-            End If
+            If host.AddressList(idx).AddressFamily = Net.Sockets.AddressFamily.InterNetwork Then pIPColl.Add(ip)
 
 
         Next
-        host = Nothing
 
     End Sub
     ReadOnly Property IPCollection() As Collection
@@ -104,11 +100,9 @@ Class IPCatcher
     Private Sub listen()
         Try
             Dim tIP As System.Net.IPAddress
-            Dim host As System.Net.IPHostEntry
             ' An unset or negative index falls back to the first address.
             If pIPCollIDX < 1 Then pIPCollIDX = 1
 
-            host = Dns.GetHostEntry(Dns.GetHostName)
             ip = pIPColl.Item(pIPCollIDX)
 
             System.Net.IPAddress.TryParse(ip, tIP)
@@ -123,7 +117,6 @@ Class IPCatcher
             Else
                 MsgBox("Error Binding to : " + ip)
             End If
-            host = Nothing
 
         Catch ex As Exception
             MsgBox("Unknown Error while Starting Socket")
@@ -136,7 +129,6 @@ Class IPCatcher
     Private Sub onrecive(ByVal ar As IAsyncResult)
         Dim i As Integer = 12
         Dim str As String = ""
-        Dim mbuffer(buffer.Length) As Byte
         ' Bytes 12 to 15 of an IPv4 header hold the source address.
         For i = 12 To 15
             str &= buffer(i).ToString & "."
