@@ -872,17 +872,17 @@ Public Class Form1
         ''' the system. PhyAddrLen carries the buffer size in and the written length out.
         ''' </summary>
         Public Declare Function SendARPRq Lib "iphlpapi.dll" Alias "SendARP" (ByVal DestIP As Int32, ByVal SrcIP As Int32, ByVal pMacAddr() As Byte, ByRef PhyAddrLen As Int32) As Int32
-        Public Sub New(ByVal pIP As String)
+        Public Sub New(ByVal ip As String)
             Try
-                pSysIP = IPAddress.Parse(pIP)
+                pSysIP = IPAddress.Parse(ip)
             Catch ex As Exception
-                pSysIP = IPAddress.Parse("0.0.0.0")
+                pSysIP = IPAddress.Any
             End Try
 
         End Sub
         Public Function arp(ByVal ppIP As String) As String
             Try
-                Dim mydebugstring As String
+                Dim MACString As String
                 Dim SysIP As IPAddress = IPAddress.Parse(ppIP)
                 Dim BIP() As Byte = SysIP.GetAddressBytes
                 Dim myMac(5) As Byte
@@ -891,11 +891,11 @@ Public Class Form1
                 Dim myLen As Int32 = myMac.Length
                 ' BitConverter keeps the address bytes in the order they appear in the address
                 ' when they are packed into the Int32.
-                SendARPRq(BitConverter.ToInt32(SysIP.GetAddressBytes, 0), 0, myMac, myLen)
-                mydebugstring = BitConverter.ToString(myMac, 0, myMac.Length)
+                SendARPRq(BitConverter.ToInt32(BIP, 0), 0, myMac, myLen)
+                MACString = BitConverter.ToString(myMac, 0, myMac.Length)
                 ' "00-1A-2B-3C-4D-5E" becomes "00:1A:2B:3C:4D:5E".
-                mydebugstring = mydebugstring.Replace("-", ":")
-                Return mydebugstring
+                MACString = MACString.Replace("-", ":")
+                Return MACString
             Catch ex As Exception
 
             End Try
