@@ -24,11 +24,7 @@ Public Class Form1
         ' the UI thread before it touches the grid.
         If Me.InvokeRequired Then
             Dim d As New DoArpDelegate(AddressOf arpdohander)
-            Dim params() As Object
-            ReDim params(1)
-            params(0) = MAC
-            params(1) = ip
-            Me.Invoke(d, params)
+            Me.Invoke(d, MAC, ip)
         Else
             ' ArpIP.arp starts from a zero-filled buffer, so an all-zero address means no hardware
             ' address was written. Such addresses are not listed.
