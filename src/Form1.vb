@@ -341,7 +341,7 @@ Public Class Form1
         ' Ticks per color step: Floor(9,000,000,000 / 255) = 35,294,117 ticks, about 3.5 s, so 255
         ' steps span one whole time frame.
         Dim factor As Long = Math.Floor(TImeFrame / 255)
-        Dim newdate As New DateTime(Now.Ticks)
+        Dim newdate As DateTime
 
         ' Count - 2 leaves out the grid's trailing new-row placeholder. Every loop over the saved
         ' grid uses the same bound.
@@ -465,7 +465,7 @@ Public Class Form1
 
     Private Sub DataGridView2_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellDoubleClick
         Try
-            pWOL.SendWOL(DataGridView2.Rows(DataGridView2.CurrentRow.Index).Cells(1).Value.ToString)
+            pWOL.SendWOL(DataGridView2.CurrentRow.Cells(1).Value.ToString)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error while sending WoL")
         End Try
@@ -765,11 +765,9 @@ Public Class Form1
                     Row.Visible = True
                 End If
             Next
-            Dim CurrentGr As New group
             Dim VisibleLines As New Collection
-            CurrentGr = ComboBoxGroupWOL.Items(GroupID)
+            Dim CurrentGr As group = ComboBoxGroupWOL.Items(GroupID)
             For lrw = 1 To CurrentGr.ListOfMACs.Count
-                CurrentGr = ComboBoxGroupWOL.Items(GroupID)
                 Dim currentMAC As String = CurrentGr.ListOfMACs(lrw)
                 For lc = 0 To DataGridView2.Rows.Count - 2
                     If currentMAC = "" Then
