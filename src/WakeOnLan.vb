@@ -4,8 +4,7 @@ Public Class WakeOnLan
     ''' <summary>
     ''' Sent to the limited broadcast address on port 7.
     ''' </summary>
-    Private pbyteip() As Byte = {255, 255, 255, 255}
-    Private pIP As New IPAddress(pbyteip)
+    Private pIP As IPAddress = IPAddress.Broadcast
     Private pEndPoint As New IPEndPoint(pIP, 7)
     Private pMyUDPClient As New UdpClient()
 
