@@ -874,10 +874,10 @@ Public Class Form1
             End Try
 
         End Sub
-        Public Function arp(ByVal ppIP As String) As String
+        Public Function arp(ByVal ip As String) As String
             Try
                 Dim MACString As String
-                Dim SysIP As IPAddress = IPAddress.Parse(ppIP)
+                Dim SysIP As IPAddress = IPAddress.Parse(ip)
                 Dim BIP() As Byte = SysIP.GetAddressBytes
                 Dim myMac(5) As Byte
 
@@ -893,7 +893,7 @@ Public Class Form1
             Catch ex As Exception
 
             End Try
-            ' Reached only when ppIP does not parse or the call throws.
+            ' Reached only when ip does not parse or the call throws.
             Return "ERROR"
         End Function
     End Class
