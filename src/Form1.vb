@@ -73,11 +73,11 @@ Public Class Form1
                         For ld = Integer.Parse(IPS) To Integer.Parse(IPE)
                             IP = IP3 + "." + CStr(ld)
                             pARPObjDo.arp(IP)
-                            ' DoEvents lets the STOP click and the results marshalled by arpdohander
-                            ' run during the loop. The 50 ms pause spaces out the requests, each of
-                            ' which gets its own thread.
-                            Application.DoEvents()
+                            ' The 50 ms pause spaces out the requests, each of which gets its own
+                            ' thread, and gives this one time to answer. DoEvents then lets the STOP
+                            ' click and the results marshalled by arpdohander run during the loop.
                             Sleep(50)
+                            Application.DoEvents()
                             If Arping = False Then
                                 Exit For
                             End If

@@ -35,7 +35,7 @@ Public Class JobTests
 
     <Fact>
     Sub ArpNowListsThePeer()
-        Dim form = Start()
+        Dim form = Start(ranges:="10.231.0-1-2")
         Try
             form.WorkingTab.SelectedTab = form.TabPageRun
             form.ButtonArpNow.PerformClick()
